@@ -1,0 +1,31 @@
+using System.Collections.Generic;
+
+namespace ExprLn
+{
+	class OprFuncLE: Op
+	{
+		static OprFuncLE()
+		{
+			Entry("LE", Create);
+		}
+		private static Op Create()
+		{
+			return new OprFuncLE();
+		}
+
+		public override int paramcount { get { return 2; }}
+
+		/// <summary>
+		/// Pushes 1 when lhs &lt;= rhs and 0 otherwise; any NaN gives 0.
+		/// </summary>
+		public override bool Eval(Stack<double> stack)
+		{
+			double rhs = stack.Pop();
+			double lhs = stack.Pop();
+
+			stack.Push((lhs <= rhs) ? 1 : 0);
+			return true;
+		}
+
+	}
+}
