@@ -648,10 +648,8 @@ namespace ExprLn
       p3d[] pt = Expr.PointsArray[pl];
       int t = pt.Length;
 
-      // Wraps n into [0, t) for both signs. With t = 4: n = 5 gives 1.25, fraction 0.25, so i = 1.
-      // n = -1 gives -0.25, fraction 0.75, so i = 3.
-      double a = n / t;
-      int i = (int)((a - Math.Floor(a)) * t);
+      // Wraps n into [0, t) for both signs. With t = 4: n = 5 gives i = 1, n = -1 gives i = 3.
+      int i = (int)(n - Math.Floor(n / t) * t);
 
       return pt[i];
     }
@@ -783,10 +781,10 @@ namespace ExprLn
   {
     public override bool Eval(System.Collections.Generic.Stack<double> stack)
     {
-      // Comparisons push 0.0 when the relation holds and 1.0 when it does not. Every comparison
-      // with NaN is false, so NaN gives 1.0 in all of them except NE.
+      // Comparisons push 1.0 when the relation holds and 0.0 when it does not. Every comparison
+      // with NaN is false, so NaN gives 0.0 in all of them except NE.
       double vy = stack.Pop(), vx = stack.Pop();
-      stack.Push((vx < vy) ? 0.0 : 1.0);
+      stack.Push((vx < vy) ? 1.0 : 0.0);
       return (true);
     }
   }
@@ -796,7 +794,7 @@ namespace ExprLn
     public override bool Eval(System.Collections.Generic.Stack<double> stack)
     {
       double vy = stack.Pop(), vx = stack.Pop();
-      stack.Push((vx <= vy) ? 0.0 : 1.0);
+      stack.Push((vx <= vy) ? 1.0 : 0.0);
       return (true);
     }
   }
@@ -806,7 +804,7 @@ namespace ExprLn
     public override bool Eval(System.Collections.Generic.Stack<double> stack)
     {
       double vy = stack.Pop(), vx = stack.Pop();
-      stack.Push((vx > vy) ? 0.0 : 1.0);
+      stack.Push((vx > vy) ? 1.0 : 0.0);
       return (true);
     }
   }
@@ -816,7 +814,7 @@ namespace ExprLn
     public override bool Eval(System.Collections.Generic.Stack<double> stack)
     {
       double vy = stack.Pop(), vx = stack.Pop();
-      stack.Push((vx >= vy) ? 0.0 : 1.0);
+      stack.Push((vx >= vy) ? 1.0 : 0.0);
       return (true);
     }
   }
@@ -826,7 +824,7 @@ namespace ExprLn
     public override bool Eval(System.Collections.Generic.Stack<double> stack)
     {
       double vy = stack.Pop(), vx = stack.Pop();
-      stack.Push((vx == vy) ? 0.0 : 1.0);
+      stack.Push((vx == vy) ? 1.0 : 0.0);
       return (true);
     }
   }
@@ -836,7 +834,7 @@ namespace ExprLn
     public override bool Eval(System.Collections.Generic.Stack<double> stack)
     {
       double vy = stack.Pop(), vx = stack.Pop();
-      stack.Push((vx != vy) ? 0.0 : 1.0);
+      stack.Push((vx != vy) ? 1.0 : 0.0);
       return (true);
     }
   }

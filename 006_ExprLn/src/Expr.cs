@@ -544,15 +544,15 @@ namespace ExprLn
                 case CoMode.TOKAKU10:
                     u = p.x;
                     v = p.y;
-                    // Log of the squared modulus, so x here is twice ln|z|.
-                    p.x = Math.Log(u * u + v * v);
+                    // Half the log of the squared modulus, so x here is ln|z|.
+                    p.x = Math.Log(u * u + v * v) / 2;
                     p.y = Math.Atan2(v, u);
                     break;
 
                 case CoMode.TOKAKU11:
                     u = p.x;
                     v = p.y;
-                    p.x = Math.Log(u * u + v * v) + u;
+                    p.x = Math.Log(u * u + v * v) / 2 + u;
                     p.y = Math.Atan2(v, u) + v;
                     break;
 
@@ -579,7 +579,7 @@ namespace ExprLn
                     // square root taken as modulus^(1/2) and half angle; u and v are reused as
                     // scratch afterwards.
                     s = v * v - u * u + 1;
-                    a = Math.Atan2(2 * u * v, s);
+                    a = Math.Atan2(2 * u * v, s) / 2;
                     r = Math.Pow(s * s + 4 * u * u * v * v, 0.25);
                     u = (r * Math.Sin(a) - u);
                     v = (r * Math.Cos(a) - v);
@@ -590,7 +590,7 @@ namespace ExprLn
                     u = p.x;
                     v = p.y;
                     s = v * v - u * u + 1;
-                    a = Math.Atan2(2 * u * v, s);
+                    a = Math.Atan2(2 * u * v, s) / 2;
                     r = Math.Pow(s * s + 4 * u * u * v * v, 0.25);
                     u = (r * Math.Sin(a) + u);
                     v = (r * Math.Cos(a) + v);
@@ -685,6 +685,8 @@ namespace ExprLn
         {
             // Defaults to 1, so the scaled coordinate modes work unscaled until it is set.
             ModConst = 1;
+            // Time-seeded until MakeLine or MakePlane reseeds it, so RAND works in any formula.
+            makeRand(0);
             PointsArray = new List<p3d[]>();
             {
                 int i;

@@ -20,7 +20,7 @@ namespace ExprLn
 			get { return -1; }
 			set {
 				if (value < 1)
-					throw new Exception("ONE()に引数がありません。");
+					throw new Exception("REAR()に引数がありません。");
 				_paramcount = value;
 			}
 		}

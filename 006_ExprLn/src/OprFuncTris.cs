@@ -25,7 +25,7 @@ namespace ExprLn
 
 			// Picks by sign: negative gives v0, zero gives v1, positive gives v2; NaN falls to
 			// default.
-			int sign = Math.Sign(v);
+			int sign = double.IsNaN(v) ? 0 : Math.Sign(v);
 			switch (sign) {
 			case	1:	stack.Push(v2);	break;
 			case	-1:	stack.Push(v0);	break;

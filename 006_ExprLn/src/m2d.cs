@@ -458,7 +458,7 @@ namespace ExprLn
         /// この行列と指定行列を加算し自身の行列にする
         /// </summary>
         /// <param name="s">加算する行列</param>
-        public void AddQ(m3d s)
+        public void AddQ(m2d s)
         {
             e00 += s.e00;
             e01 += s.e01;
@@ -480,7 +480,7 @@ namespace ExprLn
         /// この行列から指定行列を減算し自身の行列にする
         /// </summary>
         /// <param name="s">減算する行列</param>
-        public void SubQ(m3d s)
+        public void SubQ(m2d s)
         {
             e00 -= s.e00;
             e01 -= s.e01;

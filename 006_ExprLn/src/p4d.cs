@@ -355,7 +355,7 @@ namespace ExprLn
 		}
 
 		public p4d MidPoint(p4d s){
-			return new p4d((x - s.x)/2,(y - s.y)/2,(z - s.z)/2,(w - s.w)/2);
+			return new p4d((x + s.x)/2,(y + s.y)/2,(z + s.z)/2,(w + s.w)/2);
 		}
 
 		public double Det(p4d s){

@@ -19,7 +19,7 @@ Public Class Loft0
         Try
             ' This attaches to a running StoneyDesigner instance. If none is running, the call
             ' throws and the error message is shown.
-            stoneyDesigner = Microsoft.VisualBasic.Interaction.GetObject(, "StoneyDesigner.System")
+            stoneyDesigner = GetObject(, "StoneyDesigner.System")
             model = stoneyDesigner.Model
 
             If pickup(model, polyline, center0, closeflag) = False Then

@@ -40,6 +40,7 @@ Public Class Main
             myhc = New MyHandler(Me)
             pick_vm.BeginInteraction(myhc)
         Catch ex As Exception
+            ButtonPick.Enabled = True
             pick_vm = Nothing
             StoneyDesigner = Nothing
             GC.Collect()
