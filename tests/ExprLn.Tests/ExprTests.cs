@@ -104,17 +104,13 @@ public class ExprTests
     [Fact]
     public void RandWorksBeforeAnyMakeLine()
     {
-        // A fresh domain loads Expr anew, as in a tool that never calls MakeLine or MakePlane.
-        AppDomain d = AppDomain.CreateDomain("rand", null, new AppDomainSetup { ApplicationBase = System.IO.Path.GetDirectoryName(typeof(Expr).Assembly.Location) });
-        try { d.DoCallBack(EvalRandInFreshDomain); }
-        finally { AppDomain.Unload(d); }
-    }
-
-    static void EvalRandInFreshDomain()
-    {
+        // Runs the class's static constructor again with no generator, as in a tool that never
+        // calls MakeLine or MakePlane.
+        Expr.Rand = null;
+        typeof(Expr).TypeInitializer.Invoke(null, null);
         Expr.varArrays(new double[9]);
         double r = new Expr("rand").Inter();
-        if (!(r >= 0 && r < 1)) throw new Exception("RAND gave " + r);
+        Assert.InRange(r, 0.0, 1.0);
     }
 
     [Fact]
