@@ -515,7 +515,8 @@ Public Class Actor
                     For x As Integer = 0 To xcnt - 1
                         Dim p As p3d = arr(y, x)
                         Dim pt = model.CreatePoint
-                        points.Add(pt.SetVertex(p.x, p.y, p.z))
+                        pt.SetVertex(p.x, p.y, p.z)
+                        points.Add(pt)
                         model.Add(pt)
                     Next
                 Next

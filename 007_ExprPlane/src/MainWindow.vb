@@ -111,7 +111,7 @@ Public Class MainWindow
         Try
             Dim pm As New Param
             If (pm.Load(LoadDialog) = False) Then Exit Sub
-            ' This handler assigns fields one by one. An out-of-range index or count throws
+            ' This handler assigns fields one by one. A value outside a control's range throws
             ' partway through, so controls set before the failure keep their new values.
             ComboBoxCoMode.SelectedIndex = CInt(pm.CoMode)
             TextBoxModConst.Text = pm.ModConst

@@ -12,7 +12,7 @@ Public Class Param
     '------------------------------------------------------------
     ' 数式モード
     '------------------------------------------------------------
-    Public CoMode As Expr.CoMode = Expr.CoMode.None
+    Public CoMode As Expr.CoMode = Expr.CoMode.DEFAULT
     '------------------------------------------------------------
     ' 数学定数
     '------------------------------------------------------------
@@ -156,12 +156,12 @@ Public Class Param
                             U_EndVal = ValStr
                         Case "U_SECTIONCOUNT"
                             Val = str2int(ValStr)
-                            ' Section counts are clamped to 1 to 10,000,000. A value that fails to
+                            ' Section counts are clamped to 1 to 1,000,000. A value that fails to
                             ' parse comes back as 0 and so becomes 1.
                             If Val < 1 Then
                                 Val = 1
-                            ElseIf Val > 10000000 Then
-                                Val = 10000000
+                            ElseIf Val > 1000000 Then
+                                Val = 1000000
                             End If
                             U_SectionCount = Val
                         Case "U_CLOSEFLAG"
@@ -176,8 +176,8 @@ Public Class Param
                             Val = str2int(ValStr)
                             If Val < 1 Then
                                 Val = 1
-                            ElseIf Val > 10000000 Then
-                                Val = 10000000
+                            ElseIf Val > 1000000 Then
+                                Val = 1000000
                             End If
                             V_SectionCount = Val
                         Case "V_CLOSEFLAG"
@@ -198,8 +198,8 @@ Public Class Param
                             Val = str2int(ValStr)
                             If Val < 1 Then
                                 Val = 1
-                            ElseIf Val > 10000000 Then
-                                Val = 10000000
+                            ElseIf Val > 1000000 Then
+                                Val = 1000000
                             End If
                             T_SectionCount = Val
                         Case "T_NOENDFLAG"

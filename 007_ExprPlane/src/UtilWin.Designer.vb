@@ -104,7 +104,7 @@ Partial Class UtilWin
         '
         Me.OpenFileDialogPoints.DefaultExt = "csv"
         Me.OpenFileDialogPoints.FileName = "Points.csv"
-        Me.OpenFileDialogPoints.Filter = "Text(*.txt)|*.txt|CSV(*.csv)|*.csv|All files (*.*)|*.*"";"
+        Me.OpenFileDialogPoints.Filter = "Text(*.txt)|*.txt|CSV(*.csv)|*.csv|All files (*.*)|*.*"
         Me.OpenFileDialogPoints.Title = "点列読込"
         '
         'GroupBox2
