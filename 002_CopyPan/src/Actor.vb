@@ -262,7 +262,7 @@ Public Class Actor
 
     Private Function SelList() As List(Of Object)
         Dim n
-        Dim i As UInteger
+        Dim i As Integer
         Dim fig
         Dim selectflag As Boolean
         Dim type
