@@ -7,6 +7,7 @@ dotnet build All.slnx || exit 1
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0
 for tests in tests/*/bin/Debug/net48/*.Tests.dll; do
-  xvfb-run -a mono "$runner" "$tests" -parallel none -noappdomain || status=1
+  # A fresh home: Mono's file dialogs would otherwise open in the folder an earlier run left.
+  HOME=$(mktemp -d) xvfb-run -a mono "$runner" "$tests" -parallel none -noappdomain || status=1
 done
 exit $status
