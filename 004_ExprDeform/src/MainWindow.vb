@@ -75,6 +75,7 @@ Public Class MainWindow
 
         ' The spinner's maximum, 99999999, fits in Integer, so this conversion does not overflow.
         RandSeed = NumericUpDownRS.Value
+        Expr.Rand = If(RandSeed > 0, New Random(RandSeed), New Random())   ' 乱数種 0 は時刻から
 
         ' All three expressions are parsed before anything else changes. The first invalid one
         ' shows its error and nothing runs, so the variables keep their earlier values.
@@ -144,6 +145,7 @@ Public Class MainWindow
         Dim mconst As Double
 
         RandSeed = NumericUpDownRS.Value
+        Expr.Rand = If(RandSeed > 0, New Random(RandSeed), New Random())   ' 乱数種 0 は時刻から
 
         ExprX = New Expr(TextBox_x.Text)         ' 式 x
         If Not ExprX.valid Then
@@ -202,6 +204,7 @@ Public Class MainWindow
         Dim mconst As Double
 
         RandSeed = NumericUpDownRS.Value
+        Expr.Rand = If(RandSeed > 0, New Random(RandSeed), New Random())   ' 乱数種 0 は時刻から
 
         ExprX = New Expr(TextBox_x.Text)         ' 式 x
         If Not ExprX.valid Then

@@ -1,12 +1,8 @@
 Public Class StartTests
     <Fact>
-    Public Sub MainWindowOpensAndClosesOnExit()
-        Dim w As New MainWindow()
-        w.Show()
-        Application.DoEvents()
-        Assert.True(w.Visible)
-        w.ButtonEnd.PerformClick()
-        Application.DoEvents()
-        Assert.False(w.Visible)
+    Public Sub ProgramStartsWithItsMainWindowAndEndsOnExit()
+        Dim main = StartJob.RunAndExit(New Global.CurPan.My.MyApplication(), "ButtonEnd")
+        Assert.IsType(Of MainWindow)(main)
+        Assert.False(main.Visible)
     End Sub
 End Class

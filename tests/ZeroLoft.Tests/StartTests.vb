@@ -1,12 +1,8 @@
 Public Class StartTests
     <Fact>
-    Public Sub MainOpensAndClosesOnExit()
-        Dim w As New Main()
-        w.Show()
-        Application.DoEvents()
-        Assert.True(w.Visible)
-        w.ButtonEnd.PerformClick()
-        Application.DoEvents()
-        Assert.False(w.Visible)
+    Public Sub ProgramStartsWithItsMainWindowAndEndsOnExit()
+        Dim main = StartJob.RunAndExit(New Global.ZeroLoft.My.MyApplication(), "ButtonEnd")
+        Assert.IsType(Of Main)(main)
+        Assert.False(main.Visible)
     End Sub
 End Class
