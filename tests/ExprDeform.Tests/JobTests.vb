@@ -114,7 +114,7 @@ Public Class JobTests
         w.ComboBoxInMode.SelectedIndex = 2
         w.ComboBoxOutMode.SelectedIndex = 1
         w.NumericUpDownRS.Value = 7
-        Assert.Empty(Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), Window.FileAnswer(path)))
+        Assert.Empty(Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), Dialogs.FileAnswer(path)))
         Dim lines = File.ReadAllLines(path, Text.Encoding.GetEncoding(932))
         Assert.Equal({"SoftWare=ExprDeform", "CoMode=4", "ModConst=2.5", "ExprX=x+a", "ExprY=y", "ExprZ=z",
                       "VarA=0.0", "VarB=0.0", "VarC=0.0", "VarD=0.0", "VarE=0.0", "VarF=6",
@@ -122,7 +122,7 @@ Public Class JobTests
         w.Close()
 
         w = Window.Open()
-        Assert.Empty(Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Window.FileAnswer(path)))
+        Assert.Empty(Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Dialogs.FileAnswer(path)))
         Assert.Equal({4, 2, 1}, {w.ComboBoxCoMode.SelectedIndex, w.ComboBoxInMode.SelectedIndex, w.ComboBoxOutMode.SelectedIndex})
         Assert.Equal({"2.5", "x+a", "6", "ξ="}, {w.TextBoxModConst.Text, w.TextBox_x.Text, w.TextBox_f.Text, w.Label_x.Text})
         Assert.Equal(7D, w.NumericUpDownRS.Value)
@@ -135,7 +135,7 @@ Public Class JobTests
         Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "points-" & Guid.NewGuid().ToString("N") & ".csv")
         File.WriteAllLines(csv, {"7,8,9", "10,11,12"})
         Dim w = Window.Open()
-        Dim started = False, fileAnswer = Window.FileAnswer(csv)
+        Dim started = False, fileAnswer = Dialogs.FileAnswer(csv)
         Dim answer = Sub(f As Form)
                          If TypeOf f Is UtilWin Then
                              If started Then Return
@@ -162,7 +162,7 @@ Public Class JobTests
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "deform-" & Guid.NewGuid().ToString("N") & ".txt")
         File.WriteAllLines(path, {"SoftWare=ExprDeform", "##一行目", "##二行目"}, Text.Encoding.GetEncoding(932))
         Dim w = Window.Open()
-        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Window.FileAnswer(path))
+        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Dialogs.FileAnswer(path))
         Dim shown As String = Nothing, readOnlyBox As Boolean
         Dialogs.Answering(Sub() w.ButtonHint.PerformClick(),
                           Sub(f)

@@ -39,7 +39,7 @@ Public Class RuleTests
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "deform-" & Guid.NewGuid().ToString("N") & ".txt")
         File.WriteAllLines(path, lines, Text.Encoding.GetEncoding(932))
         Dim ok As Boolean, dlg As New OpenFileDialog()
-        Dialogs.Answering(Sub() ok = prm.Load(dlg), Window.FileAnswer(path))
+        Dialogs.Answering(Sub() ok = prm.Load(dlg), Dialogs.FileAnswer(path))
         Return ok
     End Function
 
@@ -61,9 +61,9 @@ Public Class RuleTests
             .VarA = "1", .VarB = "2", .VarC = "3", .VarD = "4", .VarE = "5", .VarF = "6", .InMode = 1, .OutMode = 2,
             .RandSeed = 99999999, .SelMode = Actor.SelMode.OldHide, .GroupFlag = True, .Comment = "半径" & vbCrLf & "r"}
         Dim save As New SaveFileDialog(), load As New OpenFileDialog()
-        Dialogs.Answering(Sub() saved.Save(save), Window.FileAnswer(path))
+        Dialogs.Answering(Sub() saved.Save(save), Dialogs.FileAnswer(path))
         Dim loaded As New Param
-        Dialogs.Answering(Sub() loaded.Load(load), Window.FileAnswer(path))
+        Dialogs.Answering(Sub() loaded.Load(load), Dialogs.FileAnswer(path))
         For Each f In GetType(Param).GetFields()
             Assert.Equal(f.GetValue(saved), f.GetValue(loaded))
         Next

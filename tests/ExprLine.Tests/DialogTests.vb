@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports ExprLn
 
 Public Class DialogTests
@@ -9,13 +8,13 @@ Public Class DialogTests
         Dim csv = ParamTests.NewPath(".csv")
         File.WriteAllLines(csv, {"10,11,12", "13,14,15"})
         Dim w = ParamTests.Shown()
-        Dim counts As String = Nothing, stage = 0
+        Dim counts As String = Nothing, stage = 0, csvAnswer = Dialogs.FileAnswer(csv)
         ' The CSV dialog is opened after this tick returns, so that the answering timer can answer it.
         Dim messages = Dialogs.Answering(Sub() w.ButtonUtil.PerformClick(),
             Sub(f)
                 Dim u = TryCast(f, UtilWin)
                 If u Is Nothing Then
-                    ParamTests.FileAnswer(csv)(f)
+                    csvAnswer(f)
                 ElseIf stage = 0 Then
                     stage = 1
                     u.OpenFileDialogPoints.InitialDirectory = ParamTests.Dir
@@ -36,20 +35,12 @@ Public Class DialogTests
         w.Close()
     End Sub
 
-    ''' <summary>Holds Shift down or lets it go, as the X11 keyboard state Control.ModifierKeys reads.</summary>
-    Shared Sub Shift(down As Boolean)
-        Dim x11 = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
-        Dim kb = x11.GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim table = CType(kb.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(kb), Byte())
-        table(16) = If(down, CByte(&H80), CByte(0))
-    End Sub
-
     <Fact>
     Public Sub HintShowsTheCommentAndWithShiftEditsIt()
         Dim fn = ParamTests.NewPath()
         File.WriteAllLines(fn, {"##first", "##second"}, Text.Encoding.GetEncoding(932))
         Dim w = ParamTests.Shown()
-        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), ParamTests.FileAnswer(fn))
+        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Dialogs.FileAnswer(fn))
         Dim seen As String = Nothing
         Dialogs.Answering(Sub() w.ButtonHint.PerformClick(),
             Sub(f)
@@ -58,7 +49,7 @@ Public Class DialogTests
                 h.ButtonOK.PerformClick()
             End Sub)
         Assert.Equal("first" & vbCrLf & "second|True", seen)
-        Shift(True)
+        Dialogs.HoldShift(True)
         Try
             Dialogs.Answering(Sub() w.ButtonHint.PerformClick(),
                 Sub(f)
@@ -68,11 +59,11 @@ Public Class DialogTests
                     h.ButtonOK.PerformClick()
                 End Sub)
         Finally
-            Shift(False)
+            Dialogs.HoldShift(False)
         End Try
         Assert.Equal("first" & vbCrLf & "second|False", seen)
         File.Delete(fn)
-        Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), ParamTests.FileAnswer(fn))
+        Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), Dialogs.FileAnswer(fn))
         Assert.Equal("##edited", File.ReadAllLines(fn).Last())
         w.Close()
     End Sub

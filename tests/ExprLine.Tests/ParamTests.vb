@@ -19,15 +19,6 @@ Public Class ParamTests
         Return w
     End Function
 
-    ''' <summary>Answers a file dialog by typing path as its file name and pressing Open/Save.</summary>
-    Friend Shared Function FileAnswer(path As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim name = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList)
-                   name.Text = path
-                   f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-               End Sub
-    End Function
-
     Friend Shared Function NewPath(Optional ext As String = ".txt") As String
         Return Path.Combine(Dir, Guid.NewGuid().ToString("N") & ext)
     End Function
@@ -43,7 +34,7 @@ Public Class ParamTests
         w.TextBoxStart.Text = "-1" : w.TextBoxEnd.Text = "7" : w.NumericUpDownCount.Value = 40
         w.CheckBoxClose.Checked = True : w.CheckBoxDec.Checked = True : w.CheckBoxU3D.Checked = True
         w.NumericUpDownRS.Value = 77
-        Assert.Empty(Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), FileAnswer(fn)))
+        Assert.Empty(Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), Dialogs.FileAnswer(fn)))
         Assert.Equal({"SoftWare=ExprLine", "CoMode=2", "ModConst=2.5", "ExprX=a*cos(t)", "ExprY=b*sin(t)", "ExprZ=c*t",
                       "VarA=1", "VarB=2", "VarC=3", "VarD=4", "VarE=5", "VarF=6", "SttVal=-1", "EndVal=7",
                       "SectionCount=40", "CloseFlag=1", "NoEndFlag=1", "Use3DCursor=1", "RandSeed=77", "##"},
@@ -51,7 +42,7 @@ Public Class ParamTests
         w.Close()
 
         Dim r = Shown()
-        Assert.Empty(Dialogs.Answering(Sub() r.ButtonLoad.PerformClick(), FileAnswer(fn)))
+        Assert.Empty(Dialogs.Answering(Sub() r.ButtonLoad.PerformClick(), Dialogs.FileAnswer(fn)))
         Assert.Equal({"球座標", "2.5", "a*cos(t)", "b*sin(t)", "c*t", "1", "2", "3", "4", "5", "6", "-1", "7"},
                      {r.ComboBoxCoMode.Text, r.TextBoxModConst.Text, r.TextBox_x.Text, r.TextBox_y.Text, r.TextBox_z.Text,
                       r.TextBox_a.Text, r.TextBox_b.Text, r.TextBox_c.Text, r.TextBox_d.Text, r.TextBox_e.Text, r.TextBox_f.Text,
@@ -70,7 +61,7 @@ Public Class ParamTests
             File.WriteAllLines(fn, c.Item1, Sjis)
             Dim w = Shown()
             w.ComboBoxCoMode.SelectedIndex = 5
-            Assert.Empty(Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), FileAnswer(fn)))
+            Assert.Empty(Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Dialogs.FileAnswer(fn)))
             Assert.Equal(c.Item2, w.ComboBoxCoMode.SelectedIndex)
             Assert.Equal(CDec(c.Item3), w.NumericUpDownCount.Value)
             w.Close()
@@ -82,14 +73,14 @@ Public Class ParamTests
         Dim fn = NewPath()
         Dim p As New Param With {.Comment = "一行目" & vbCrLf & "二行目 = 2", .ExprX = "t*円"}
         Dim dlg As New SaveFileDialog With {.InitialDirectory = Dir}
-        Assert.Empty(Dialogs.Answering(Sub() Assert.True(p.Save(dlg)), FileAnswer(fn)))
+        Assert.Empty(Dialogs.Answering(Sub() Assert.True(p.Save(dlg)), Dialogs.FileAnswer(fn)))
         Dim lines = File.ReadAllLines(fn, Sjis)
         Assert.Equal({"ExprX=t*円", "##一行目", "##二行目 = 2"}, {lines(3), lines(lines.Length - 2), lines(lines.Length - 1)})
         Assert.Equal(Encoding.UTF8.GetByteCount("一行目") - 3, Sjis.GetByteCount("一行目"))
 
         Dim q As New Param()
         Dim dlgOpen As New OpenFileDialog With {.InitialDirectory = Dir}
-        Assert.Empty(Dialogs.Answering(Sub() Assert.True(q.Load(dlgOpen)), FileAnswer(fn)))
+        Assert.Empty(Dialogs.Answering(Sub() Assert.True(q.Load(dlgOpen)), Dialogs.FileAnswer(fn)))
         Assert.Equal(p.Comment, q.Comment)
         Assert.Equal("t*円", q.ExprX)
         Assert.False(Dialogs.Answering(Sub() Assert.False(q.Load(dlgOpen)), Sub(f) f.Close()).Any())

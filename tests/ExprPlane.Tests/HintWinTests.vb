@@ -21,7 +21,7 @@ Public Class HintWinTests
         Dim src = Path.Combine(Path.GetTempPath(), "ExprPlane-" & Guid.NewGuid().ToString("N") & ".txt")
         File.WriteAllLines(src, {"ExprX=u", "##球面の網", "##二行目"}, Encoding.GetEncoding(932))
         Dim w = Panel.Open()
-        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Sub(f) Panel.ChooseFile(f, src))
+        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Dialogs.FileAnswer(src))
         Dim shown As String = Nothing
         Assert.True(Hint(w, Sub(hw)
                                 shown = hw.TextBoxComment.Text
@@ -36,7 +36,7 @@ Public Class HintWinTests
         ModelFile.NotRunning()
         Dim w = Panel.Open()
         Dim shown As String = Nothing
-        Panel.HoldShift(True)
+        Dialogs.HoldShift(True)
         Try
             Assert.False(Hint(w, Sub(hw)
                                      hw.TextBoxComment.Text = "新しい" & vbLf & "メモ"   ' as Mono's box holds a typed line break
@@ -47,7 +47,7 @@ Public Class HintWinTests
                         hw.ButtonCancel.PerformClick()
                     End Sub)
         Finally
-            Panel.HoldShift(False)
+            Dialogs.HoldShift(False)
         End Try
         Hint(w, Sub(hw)
                     shown = hw.TextBoxComment.Text

@@ -1,9 +1,8 @@
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Test helpers for ExprPlane's windows: open the main window, set a grid, read the model's
-''' figures back, answer a file dialog, hold Shift.
+''' figures back.
 ''' </summary>
 Friend Module Panel
     ''' <summary>Opens the main window as the program does at its start.</summary>
@@ -31,19 +30,4 @@ Friend Module Panel
         Return figure.Split(" "c).Skip(2).Where(Function(s) s <> "|" AndAlso s <> "open" AndAlso s <> "closed").
             Select(Function(s) Double.Parse(s, Globalization.CultureInfo.InvariantCulture)).ToArray()
     End Function
-
-    ''' <summary>Answers a file dialog (Mono's dialog form): types the path as its file name and presses Open/Save.</summary>
-    Sub ChooseFile(f As Form, path As String)
-        Dim box = f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList)
-        box.Text = path
-        CType(f.AcceptButton, Button).PerformClick()
-    End Sub
-
-    ''' <summary>Holds Shift down, or lets it go, in Mono's X11 keyboard state that Control.ModifierKeys reads.</summary>
-    Sub HoldShift(down As Boolean)
-        Dim x11 = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
-        Dim kb = x11.GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim table = CType(kb.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(kb), Byte())
-        table(Keys.ShiftKey) = If(down, CByte(&H80), CByte(0))
-    End Sub
 End Module

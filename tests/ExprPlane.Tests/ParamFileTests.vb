@@ -10,11 +10,11 @@ Public Class ParamFileTests
     End Function
 
     Private Shared Sub LoadFile(w As MainWindow, file As String)
-        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Sub(f) Panel.ChooseFile(f, file))
+        Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Dialogs.FileAnswer(file))
     End Sub
 
     Private Shared Sub SaveFile(w As MainWindow, file As String)
-        Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), Sub(f) Panel.ChooseFile(f, file))
+        Dialogs.Answering(Sub() w.ButtonSave.PerformClick(), Dialogs.FileAnswer(file))
     End Sub
 
     <Fact>
@@ -47,7 +47,7 @@ Public Class ParamFileTests
         Dim src = TempFile(), dst = TempFile()
         File.WriteAllLines(src, {"u_sectioncount=5000000", "V_SectionCount=0", "T_SectionCount=99999999", "CoMode=99", "Type=9"}, Sjis)
         Dim w = Panel.Open()
-        Dim msgs = Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Sub(f) Panel.ChooseFile(f, src))
+        Dim msgs = Dialogs.Answering(Sub() w.ButtonLoad.PerformClick(), Dialogs.FileAnswer(src))
         Assert.Empty(msgs)
         Assert.Equal(1000000D, w.NumericUpDown_U_Count.Value)
         Assert.Equal(1D, w.NumericUpDown_V_Count.Value)

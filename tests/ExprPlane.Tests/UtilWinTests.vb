@@ -9,7 +9,7 @@ Public Class UtilWinTests
         Dim msgs = Dialogs.Answering(Sub() w.ButtonUtil.PerformClick(),
             Sub(f)
                 Dim uw = CType(f, UtilWin)
-                Dialogs.Answering(Sub() press(uw).PerformClick(), Sub(fd) Panel.ChooseFile(fd, file))
+                Dialogs.Answering(Sub() press(uw).PerformClick(), Dialogs.FileAnswer(file))
                 count = If(press(uw).Tag.ToString() = "0", uw.TextBoxPar1Cnt.Text, uw.TextBoxPar2Cnt.Text)
                 uw.ButtonClose.PerformClick()
             End Sub)

@@ -38,4 +38,27 @@ Public Module Dialogs
         End Try
         Return messages
     End Function
+
+    ''' <summary>
+    ''' An answer for Answering that types path as a file dialog's file name and presses its
+    ''' Open/Save button, once the dialog has been shown for a few ticks: Mono's dialog can
+    ''' deadlock when closed while it is still filling its file list.
+    ''' </summary>
+    Public Function FileAnswer(path As String) As Action(Of Form)
+        Dim ticks = 0
+        Return Sub(f)
+                   ticks += 1
+                   If ticks < 4 Then Return
+                   f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = path
+                   CType(f.AcceptButton, Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Holds Shift down, or lets it go, in Mono's X11 keyboard state that Control.ModifierKeys reads.</summary>
+    Public Sub HoldShift(down As Boolean)
+        Dim x11 = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim kb = x11.GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim table = CType(kb.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(kb), Byte())
+        table(Keys.ShiftKey) = If(down, CByte(&H80), CByte(0))
+    End Sub
 End Module
