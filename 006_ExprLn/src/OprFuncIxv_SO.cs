@@ -38,7 +38,7 @@ namespace ExprLn
 			double t = stack.Pop();
 
 			if (t < 0) {
-				stack.Push(vec[0]);
+				stack.Push(vec[1]);
 			} else if (t < 1) {
 				t *= dim;
 
@@ -52,7 +52,7 @@ namespace ExprLn
 				};
 				stack.Push(Plot.Special1d(wv, alpha));
 			} else {
-				stack.Push(vec[vec_cnt - 1]);
+				stack.Push(vec[vec_cnt - 2]);
 			}
 
 			return true;

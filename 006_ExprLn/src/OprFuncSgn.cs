@@ -21,7 +21,8 @@ namespace ExprLn
 
 		public override bool Eval(Stack<double> stack)
 		{
-			stack.Push(Convert.ToDouble(Math.Sign(stack.Pop())));
+			double v = stack.Pop();
+			stack.Push(double.IsNaN(v) ? v : Convert.ToDouble(Math.Sign(v)));
 
 			return true;
 		}

@@ -200,7 +200,7 @@ namespace ExprLn
 					}
 				}
 
-				obj.Add(new TokenCode( Double.Parse(sb.ToString())));
+				obj.Add(new TokenCode( Double.Parse(sb.ToString(), System.Globalization.CultureInfo.InvariantCulture)));
 			}
 			else{
 				// Digits too many for a long make Parse throw, and the constructor turns that into

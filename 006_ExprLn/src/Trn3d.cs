@@ -102,7 +102,7 @@ class Trn3d
 		return MakeRotZSC(Math.Sin(rad), Math.Cos(rad));
 	}
 	
-	private m4d MakeRotZdeg(double deg)
+	public static m4d MakeRotZdeg(double deg)
 	{
 		return MakeRotZrad(deg2rad(deg));
 	}

@@ -132,6 +132,27 @@ public class ExprTests
         Assert.Equal(2.0, Eval("TRIS(0/0,1,2,3)"));
     }
 
+    [Fact]
+    public void IxvSoEndsAtTheInnerValuesOutsideZeroToOne()
+    {
+        // One span from 10 to 20; 0 and 30 only steer its ends.
+        Assert.Equal(10.0, Eval("IXV_SO(0,0,10,20,30)"));
+        Assert.Equal(10.0, Eval("IXV_SO(-0.5,0,10,20,30)"));
+        Assert.Equal(20.0, Eval("IXV_SO(1,0,10,20,30)"));
+    }
+
+    [Fact]
+    public void DecimalNumbersReadTheSameInACommaCulture()
+    {
+        var culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+        System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+        try {
+            Assert.Equal(1.5, Eval("1.5"));
+        } finally {
+            System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+        }
+    }
+
     [Theory]
     [InlineData("foo+1", "未登録の名称です")]
     [InlineData("(1+2", ")がない")]
