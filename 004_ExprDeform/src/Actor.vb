@@ -174,6 +174,7 @@ Public Class Actor
             vm.Redraw()
 
         Catch ex As Exception
+            If model IsNot Nothing Then model.EndUndoCommand()
             Throw ex
         Finally
             ' Drops the references to the host objects and forces a collection. This releases
@@ -269,6 +270,7 @@ Public Class Actor
             vm.Redraw()
 
         Catch ex As Exception
+            If model IsNot Nothing Then model.EndUndoCommand()
             Throw ex
         Finally
             sys = Nothing
@@ -360,6 +362,7 @@ Public Class Actor
             vm.Redraw()
 
         Catch ex As Exception
+            If model IsNot Nothing Then model.EndUndoCommand()
             Throw ex
         Finally
             sys = Nothing
@@ -485,14 +488,14 @@ Public Class Actor
 
         result = CalcList(plist, msg)
 
+        If result = False Then
+            Throw New Exception(msg)
+        End If
+
         SetVertex(obj, plist)
 
         obj.Select = False
         model.Add(obj)
-
-        If result = False Then
-            Throw New Exception(msg)
-        End If
     End Sub
 
     ''' <summary>
@@ -832,16 +835,16 @@ Public Class Actor
 
         result = CalcList(plist, msg)
 
+        If result = False Then
+            Throw New Exception(msg)
+        End If
+
         For i = 0 To vc - 1
             SetPosition(obj.Vertices(i), plist(i))
         Next i
 
         obj.Select = False
         model.Add(obj)
-
-        If result = False Then
-            Throw New Exception(msg)
-        End If
     End Sub
 
     ''' <summary>

@@ -67,7 +67,7 @@ Public Class Actor
         Dim obj, crs, tr
         Try
             ' This attaches to the application instance that is already running. If none is
-            ' running the call throws, and the empty Catch ends the run without a message.
+            ' running the call throws, and the Catch ends the run without a message.
             sys = GetObject(, "StoneyDesigner.System")
             If sys Is Nothing Then Return
             vm = sys.ViewManager
@@ -122,6 +122,7 @@ Public Class Actor
             mdl.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
+            If model IsNot Nothing Then model.EndUndoCommand()
         Finally
             ' Drops every reference to the application's objects and forces a collection, so their
             ' wrappers are released even after a failure.
@@ -346,6 +347,7 @@ Public Class Actor
             mdl.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
+            If model IsNot Nothing Then model.EndUndoCommand()
         Finally
             sys = Nothing
             model = Nothing
@@ -459,6 +461,7 @@ Public Class Actor
             mdl.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
+            If model IsNot Nothing Then model.EndUndoCommand()
         Finally
             sys = Nothing
             model = Nothing
@@ -533,6 +536,7 @@ Public Class Actor
             mdl.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
+            If model IsNot Nothing Then model.EndUndoCommand()
         Finally
             sys = Nothing
             model = Nothing

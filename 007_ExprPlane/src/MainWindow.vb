@@ -70,6 +70,7 @@ Public Class MainWindow
             T_EndStr = .T_EndStr
             T_SectionCount = .T_SectionCount
             T_NoEndFlag = .T_NoEndFlag
+            .Dispose()
         End With
         If r = System.Windows.Forms.DialogResult.Yes Then
             doMulti()

@@ -156,7 +156,7 @@ Imports System.Runtime.InteropServices
         End Sub
 
 
-        <ComVisible(True), DispId(14)> _
+        <ComVisible(True), DispId(15)> _
         Public Sub OnAfterRedo(ByVal sysObj As Object)
         End Sub
 

@@ -23,10 +23,15 @@ Namespace HostStandIn
             List.Add(fig)
         End Sub
 
-        ' There is no undo here; the commands only bracket a change.
+        ' There is no undo here; the commands only bracket a change, and one must end before the
+        ' next begins.
+        Private openUndo As String
         Public Sub BeginUndoCommand(name As String)
+            If openUndo IsNot Nothing Then Throw New InvalidOperationException("undo command '" & openUndo & "' is still open")
+            openUndo = name
         End Sub
         Public Sub EndUndoCommand()
+            openUndo = Nothing
         End Sub
 
         Public Function CreatePoint() As Figure

@@ -188,6 +188,10 @@ Public Class JobTests
         messages = Dialogs.Answering(Sub() w.ButtonExec.PerformClick())
         Assert.Equal("変形：オーバーフロー", Assert.Single(messages))
         Assert.Equal({"point sel 0.5 1 2 3"}, Window.Figures())
+        ' The failed job closed its undo command, so the next one runs.
+        w.TextBox_x.Text = "x+1"
+        Assert.Empty(Dialogs.Answering(Sub() w.ButtonExec.PerformClick()))
+        Assert.Equal({"point sel 0.5 2 2 3"}, Window.Figures())
         w.Close()
     End Sub
 End Class

@@ -89,6 +89,22 @@ Public Class GenerateTests
         w.Close()
     End Sub
 
+    ' An overflow adds nothing and shows nothing; it closes its undo command, so the next 生成 runs.
+    <Fact>
+    Public Sub OverflowAddsNothingAndTheNextGenerateRuns()
+        ModelFile.Use("# empty")
+        Dim w = Panel.Open()
+        Panel.Grid(w, "1", 1, "1", 1)
+        w.ComboBoxType.SelectedIndex = 5
+        w.TextBox_z.Text = "exp(u*1000)"
+        Assert.Empty(Dialogs.Answering(Sub() w.ButtonExec.PerformClick()))
+        Assert.Empty(Panel.Figures())
+        w.TextBox_z.Text = "0"
+        w.ButtonExec.PerformClick()
+        Assert.Equal(4, Panel.Figures().Length)
+        w.Close()
+    End Sub
+
     <Fact>
     Public Sub MultiGenerateRepeatsOverT()
         ModelFile.Use("# empty")
