@@ -947,7 +947,6 @@ Public Class Actor
         Dim i, vc As Integer
         Dim plist() As p3d
         Dim msg As String = ""
-        Dim result As Boolean
         Dim obj As Object
 
         obj = old.GetCopy
