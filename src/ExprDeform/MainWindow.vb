@@ -77,7 +77,7 @@ Public Class MainWindow
         RandSeed = NumericUpDownRS.Value
         Expr.Rand = If(RandSeed > 0, New Random(RandSeed), New Random())   ' 乱数種 0 は時刻から
 
-        ' All three expressions are parsed before anything else changes. The first invalid one
+        ' All three expressions are parsed before the variables are read. The first invalid one
         ' shows its error and nothing runs, so the variables keep their earlier values.
         ExprX = New Expr(TextBox_x.Text)         ' 式 x
         If Not ExprX.valid Then
