@@ -36,7 +36,7 @@ Public Class MainWindow
         End If
     End Sub
 
-    Private Sub ButtonMem0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonMem0.Click, _
+    Private Sub ButtonMem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonMem0.Click, _
                 ButtonMem1.Click, ButtonMem2.Click, ButtonMem3.Click, _
                 ButtonMem4.Click, ButtonMem5.Click, ButtonMem6.Click, _
                 ButtonMem7.Click, ButtonMem8.Click, ButtonMem9.Click
