@@ -1,7 +1,7 @@
 Public Class Actor
     Private sys
     Private vm
-    Private cur
+    Private plane
     Sub New()
 
     End Sub
@@ -13,10 +13,10 @@ Public Class Actor
             ' while a later failure returns a partly filled Mem.
             Grid = New Mem
 
-            Grid.GridSize = cur.GridSize
-            Grid.GridCount = cur.GridCount
+            Grid.GridSize = plane.GridSize
+            Grid.GridCount = plane.GridCount
             Dim x1 = Nothing, y1 = Nothing, z1 = Nothing, x2 = Nothing, y2 = Nothing, z2 = Nothing, x3 = Nothing, y3 = Nothing, z3 = Nothing
-            cur.GetPosition(x1, y1, z1, x2, y2, z2, x3, y3, z3)
+            plane.GetPosition(x1, y1, z1, x2, y2, z2, x3, y3, z3)
             Grid.Pos = New ExprLn.p3d(x1, y1, z1)
             Grid.Dir1 = New ExprLn.p3d(x2, y2, z2)
             Grid.Dir2 = New ExprLn.p3d(x3, y3, z3)
@@ -29,9 +29,9 @@ Public Class Actor
     Sub SetGrid(ByVal Grid As Mem)
         Try
             Pre()
-            cur.GridSize = Grid.GridSize
-            cur.GridCount = Grid.GridCount
-            cur.SetPosition(Grid.Pos.x, Grid.Pos.y, Grid.Pos.z, Grid.Dir1.x, Grid.Dir1.y, Grid.Dir1.z, Grid.Dir2.x, Grid.Dir2.y, Grid.Dir2.z)
+            plane.GridSize = Grid.GridSize
+            plane.GridCount = Grid.GridCount
+            plane.SetPosition(Grid.Pos.x, Grid.Pos.y, Grid.Pos.z, Grid.Dir1.x, Grid.Dir1.y, Grid.Dir1.z, Grid.Dir2.x, Grid.Dir2.y, Grid.Dir2.z)
             ' Redraw runs only after every value is set; any earlier failure skips it.
             vm.Redraw()
         Catch ex As Exception
@@ -43,10 +43,10 @@ Public Class Actor
         sys = GetObject(, "StoneyDesigner.System")
         If sys Is Nothing Then Throw New Exception("StoneyDesignerに繋がりません。")
         vm = sys.ViewManager
-        cur = vm.DrawingPlane
+        plane = vm.DrawingPlane
     End Sub
     Private Sub Post()
-        cur = Nothing
+        plane = Nothing
         vm = Nothing
         sys = Nothing
         ' Clearing the fields before collecting lets the application objects be released on each
