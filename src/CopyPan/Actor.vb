@@ -213,9 +213,6 @@ Public Class Actor
                         Tranflag = False
                         Return
                     Case CoMode.Mem
-                        ' Maps from the In frame to the Out frame: undo the In matrix, then apply
-                        ' the Out one. If InMat is a pure shift of +5 along X and OutMat is
-                        ' identity, figures move by -5 along X.
                         SetMat(OutMat * curmat.Invert())
                         Tranflag = True
                         Return
@@ -231,6 +228,9 @@ Public Class Actor
                         Tranflag = True
                         Return
                     Case CoMode.Mem
+                        ' Maps from the In frame to the Out frame: undo the In matrix, then apply
+                        ' the Out one. If InMat is a pure shift of +5 along X and OutMat is
+                        ' identity, figures move by -5 along X.
                         SetMat(OutMat * InMat.Invert())
                         Tranflag = True
                         Return
