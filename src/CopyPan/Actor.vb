@@ -86,13 +86,13 @@ Public Class Actor
         End Try
     End Sub
     Private Sub CopyAll()
-        Dim loc As List(Of Object)
-        Dim lo
+        Dim figs As List(Of Object)
+        Dim fig
         ' The selection is gathered before any copy is added. New figures therefore never enter
         ' the loop, and only figures selected at the start are copied.
-        loc = SelList()
-        For Each lo In loc
-            CopySingle(lo)
+        figs = SelList()
+        For Each fig In figs
+            CopySingle(fig)
         Next
     End Sub
     Private Sub CopySingle(ByVal obj As Object)
@@ -146,14 +146,14 @@ Public Class Actor
         End Try
     End Sub
     Private Sub MoveAll()
-        Dim loc As List(Of Object)
-        Dim lo
-        loc = SelList()
-        For Each lo In loc
+        Dim figs As List(Of Object)
+        Dim fig
+        figs = SelList()
+        For Each fig In figs
             ' Must come before Trans, inside BeginUndoCommand, so that undo restores the position
             ' before the move.
-            lo.BackupForUndoCommand()
-            Trans(lo)
+            fig.BackupForUndoCommand()
+            Trans(fig)
         Next
     End Sub
 
@@ -268,7 +268,7 @@ Public Class Actor
         Dim type
 
         n = model.FigureCount
-        Dim loadlist As New List(Of Object)()
+        Dim figs As New List(Of Object)()
 
         For i = 0 To n - 1
             fig = model.Figures(i)
@@ -286,11 +286,11 @@ Public Class Actor
                          Type_META_PYRAMID, Type_META_CONE, Type_META_CYLINDER, _
                          Type_META_CURVE, Type_META_TMESH, Type_HEIGHT_FIELD, Type_PART_FIGURE, _
                          Type_CAMERA_PATH, Type_LIGHT
-                        loadlist.Add(fig)
+                        figs.Add(fig)
                 End Select
             End If
         Next
 
-        Return loadlist
+        Return figs
     End Function
 End Class
