@@ -22,7 +22,7 @@ Public Class MainWindow
         ' Index 2 is the stored position. Move stays enabled whenever either side uses it, since
         ' the two stored matrices can differ; the same world or cursor mode on both sides disables
         ' it.
-        If ComboBoxInMode.SelectedIndex <> 2 And ComboBoxOutMode.SelectedIndex <> 2 Then
+        If ComboBoxInMode.SelectedIndex <> Actor.CoMode.Mem And ComboBoxOutMode.SelectedIndex <> Actor.CoMode.Mem Then
             If ComboBoxInMode.SelectedIndex = ComboBoxOutMode.SelectedIndex Then
                 ButtonMove.Enabled = False
             Else
