@@ -209,11 +209,11 @@ Public Class Actor
 			If vcount <= 0 Then Exit Sub
 
 			If shft > 0 Then
+				shft = shft Mod vcount
+			Else
 				' Negative or zero steps become the equivalent forward step, e.g. 5 vertices and
 				' shft -2 give 2, then 5 - 2 = 3; shft 0 gives 5, which leaves the order
 				' unchanged.
-				shft = shft Mod vcount
-			Else
 				shft = -shft
 				shft = shft Mod vcount
 				shft = vcount - shft
