@@ -149,8 +149,8 @@ Public Class Actor
 	Private Sub DotStart(ByVal line)
 		Try
 			Dim points() = Nothing
-			Dim z, b
-			line.GetLoopData(points, z, b)
+			Dim ends, closed
+			line.GetLoopData(points, ends, closed)
 
 			' A line with no vertices adds no point; an error on one line is swallowed, so the
 			' other lines are still processed.
@@ -178,8 +178,8 @@ Public Class Actor
 	Private Sub DotEnd(ByVal line)
 		Try
 			Dim points() = Nothing
-			Dim z, b
-			line.GetLoopData(points, z, b)
+			Dim ends, closed
+			line.GetLoopData(points, ends, closed)
 
 			If points.Count > 0 Then
 				Dim ps = points(points.Count - 1)
@@ -241,8 +241,8 @@ Public Class Actor
 
 	Private Function getPoints(ByVal line As Object) As List(Of p3d)
 		Dim points() = Nothing
-		Dim z, b
-		line.GetLoopData(points, z, b)
+		Dim ends, closed
+		line.GetLoopData(points, ends, closed)
 
 		getPoints = New List(Of p3d)
 
@@ -254,8 +254,8 @@ Public Class Actor
 
 	Private Sub shftPoints(ByVal line As Object, ByVal vx() As p3d, ByVal shft As Integer)
 		Dim points() = Nothing
-		Dim z, b
-		line.GetLoopData(points, z, b)
+		Dim ends, closed
+		line.GetLoopData(points, ends, closed)
 
 		Dim vrtx As Integer = points.Count
 		For i As Integer = 0 To vrtx - 1
