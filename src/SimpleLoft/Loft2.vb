@@ -39,22 +39,22 @@ Public Class Loft2
     End Sub
 
     Private Function Get2Polyline(ByVal model As Object, ByVal line As Object, ByVal points As Object, ByVal flags As Boolean(), ByVal changeFlag As Boolean) As Boolean
-        Dim skin As Object
+        Dim figure As Object
         Dim cnt As Object = 0
         '選択パスの取得
         For i As Integer = 0 To model.FigureCount - 1
-            skin = model.Figures(i)
-            If skin.Type = Type_Polyline AndAlso skin.Select Then
+            figure = model.Figures(i)
+            If figure.Type = Type_Polyline AndAlso figure.Select Then
                 ' Checked before storing, so a third selected polyline is refused before it would
                 ' go past the two slots of line.
                 If cnt >= 2 Then
                     MessageBox.Show("二つ以上のポリラインが選ばれています。")
                     Return False
                 End If
-                line(cnt) = skin
+                line(cnt) = figure
                 cnt += 1
             End If
-            skin = Nothing
+            figure = Nothing
         Next
         If cnt < 2 Then
             MessageBox.Show("実行には二本のポリラインが必要です。")
