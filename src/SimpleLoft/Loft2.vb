@@ -127,20 +127,20 @@ Public Class Loft2
         Dim ix1 As Integer
 
         If quadflag Then
-            Dim idtri As New List(Of IdQuad)
+            Dim idquad As New List(Of IdQuad)
             For rnk As Integer = 0 To RankCount - 1
                 ' Vertex index is rnk * count + i, one row per rank. With count 4 and RankCount 3
                 ' there are rows 0 to 3 (16 vertices), and row 1 starts at index 4.
                 ix1 = rnk * count
                 ix0 = ix1
                 For i = 0 To count - 2
-                    idtri.Add(New IdQuad(ix0, ix0 + 1, ix0 + count + 1, ix0 + count))
+                    idquad.Add(New IdQuad(ix0, ix0 + 1, ix0 + count + 1, ix0 + count))
                     ix0 += 1
                 Next
                 If closeflag Then
                     ' Joins the last vertex of the row back to its first, plus the same pair on
                     ' the next row, so a closed loop has no seam.
-                    idtri.Add(New IdQuad(ix0, ix1, ix1 + count, ix0 + count))
+                    idquad.Add(New IdQuad(ix0, ix1, ix1 + count, ix0 + count))
                 End If
             Next
 
@@ -148,7 +148,7 @@ Public Class Loft2
             Dim allx(alls.Count - 1) As Object
             Dim ally(alls.Count - 1) As Object
             Dim allz(alls.Count - 1) As Object
-            Dim idtris(idtri.Count - 1) As Object
+            Dim idquads(idquad.Count - 1) As Object
 
             ii = 0
             For Each p In alls
@@ -160,10 +160,10 @@ Public Class Loft2
 
             ii = 0
             Dim arry() As Object
-            For Each quad In idtri
-                ' Each element of idtris holds its own four-index array for one face.
+            For Each quad In idquad
+                ' Each element of idquads holds its own four-index array for one face.
                 arry = New Object() {quad.ix0, quad.ix1, quad.ix2, quad.ix3}
-                idtris(ii) = arry.Clone
+                idquads(ii) = arry.Clone
                 ii += 1
             Next
 
@@ -171,7 +171,7 @@ Public Class Loft2
             ' it.
             model.BeginUndoCommand("単純ロフト")
             Dim stMesh As Object = model.CreateSDivSurface
-            stMesh.Init(allx, ally, allz, idtris)
+            stMesh.Init(allx, ally, allz, idquads)
             model.Add(stMesh)
             model.EndUndoCommand()
 
