@@ -147,19 +147,19 @@ Public Class Loft0
     Private Function Builder(ByVal model As Object, ByVal line As List(Of p3d), ByVal center As p3d, ByVal rank As Integer, ByVal closeflag As Boolean, ByVal quadf As Boolean) As Boolean
         ' Vertex layout: ring 0 is the polyline itself, ring k (1 to rank-1) lies at t = k/rank
         ' toward the centre, and the centre is last. For nIx = 4 and rank = 3 the rings use
-        ' indices 0-3, 4-7 and 8-11, and the centre is 12, so lines.Count = nIx*rank + 1.
+        ' indices 0-3, 4-7 and 8-11, and the centre is 12, so vertices.Count = nIx*rank + 1.
         Dim nIx As Integer = line.Count
-        Dim lines As New List(Of p3d)
-        lines.AddRange(line)
+        Dim vertices As New List(Of p3d)
+        vertices.AddRange(line)
         ' With rank = 1 no inner rings are added, and the faces below reduce to a single fan from
         ' the polyline to the centre.
         For k As Integer = 1 To rank - 1
             Dim t As Double = CDbl(k) / rank
             For i As Integer = 0 To nIx - 1
-                lines.Add(p3d.Interpolate(line(i), center, t))
+                vertices.Add(p3d.Interpolate(line(i), center, t))
             Next
         Next
-        lines.Add(center)
+        vertices.Add(center)
 
         If quadf Then
             Dim quads As New List(Of IdQuad)
@@ -184,19 +184,19 @@ Public Class Loft0
             ' gets nIx-1 of them and a closed one gets one more.
             For i As Integer = 0 To nIx - 2
                 Dim i2 As Integer = nIx * (rank - 1) + i
-                quads.Add(New IdQuad(i2, i2 + 1, lines.Count - 1))
+                quads.Add(New IdQuad(i2, i2 + 1, vertices.Count - 1))
             Next
             If closeflag Then
                 Dim i2 As Integer = nIx * (rank - 1)
-                quads.Add(New IdQuad(i2 + nIx - 1, i2, lines.Count - 1))
+                quads.Add(New IdQuad(i2 + nIx - 1, i2, vertices.Count - 1))
             End If
 
-            Dim pntx(lines.Count - 1) As Object
-            Dim pnty(lines.Count - 1) As Object
-            Dim pntz(lines.Count - 1) As Object
+            Dim pntx(vertices.Count - 1) As Object
+            Dim pnty(vertices.Count - 1) As Object
+            Dim pntz(vertices.Count - 1) As Object
             Dim quadidx(quads.Count - 1) As Object
             Dim i3 As Integer = 0
-            For Each elem As p3d In lines
+            For Each elem As p3d In vertices
                 pntx(i3) = elem.x
                 pnty(i3) = elem.y
                 pntz(i3) = elem.z
@@ -239,21 +239,21 @@ Public Class Loft0
             Next
             For i As Integer = 0 To nIx - 2
                 Dim i2 As Integer = nIx * (rank - 1) + i
-                tris.Add(New IdTri(i2, i2 + 1, lines.Count - 1))
+                tris.Add(New IdTri(i2, i2 + 1, vertices.Count - 1))
             Next
             If closeflag Then
                 Dim i2 As Integer = nIx * (rank - 1)
-                tris.Add(New IdTri(i2 + nIx - 1, i2, lines.Count - 1))
+                tris.Add(New IdTri(i2 + nIx - 1, i2, vertices.Count - 1))
             End If
 
-            Dim pntx(lines.Count - 1) As Object
-            Dim pnty(lines.Count - 1) As Object
-            Dim pntz(lines.Count - 1) As Object
+            Dim pntx(vertices.Count - 1) As Object
+            Dim pnty(vertices.Count - 1) As Object
+            Dim pntz(vertices.Count - 1) As Object
             Dim tria(tris.Count - 1) As Object
             Dim trib(tris.Count - 1) As Object
             Dim tric(tris.Count - 1) As Object
             Dim i3 As Integer = 0
-            For Each elem As p3d In lines
+            For Each elem As p3d In vertices
                 pntx(i3) = elem.x
                 pnty(i3) = elem.y
                 pntz(i3) = elem.z
