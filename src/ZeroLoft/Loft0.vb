@@ -56,10 +56,10 @@ Public Class Loft0
     End Sub
     Private Function pickup(ByVal model As Object, ByRef line As List(Of p3d), ByRef point As p3d, ByRef closeflag As Boolean) As Boolean
 
-        Dim object0 As Object = Nothing
-        Dim object1 As Object = Nothing
+        Dim polylineFigure As Object = Nothing
+        Dim vertexFigure As Object = Nothing
 
-        Dim n1 As Integer = 0
+        Dim npoly As Integer = 0
         Dim nv As Integer = 0
         ' Exactly one polyline and at most one vertex may be selected. Any other selected figure
         ' type aborts the loft.
@@ -72,27 +72,27 @@ Public Class Loft0
                             MessageBox.Show("頂点が二つ以上選ばれています")
                             Return False
                         End If
-                        object1 = figure
+                        vertexFigure = figure
                         nv += 1
                     Case Type_Polyline
-                        If n1 >= 1 Then
+                        If npoly >= 1 Then
                             MessageBox.Show("ポリラインが二つ以上選ばれています")
                             Return False
                         End If
-                        object0 = figure
-                        n1 += 1
+                        polylineFigure = figure
+                        npoly += 1
                     Case Else
                         MessageBox.Show("ポリライン、または、頂点以外の図形が選ばれています")
                         Return False
                 End Select
             End If
         Next
-        If n1 < 1 Then
+        If npoly < 1 Then
             MessageBox.Show("ポリラインが選択されていません")
             Return False
         End If
 
-        If GetFirstBlock(object0, line, closeflag) = False Then
+        If GetFirstBlock(polylineFigure, line, closeflag) = False Then
             MessageBox.Show("ポリラインが複数のブロックで構成されています。")
             Return False
         End If
@@ -100,7 +100,7 @@ Public Class Loft0
         If nv < 1 Then
             point = Nothing
         Else
-            point = Vertex2Pnt(object1)
+            point = Vertex2Pnt(vertexFigure)
         End If
 
         Return True
