@@ -76,9 +76,9 @@ Imports System.Runtime.InteropServices
             view = viewObj
 
 
-            Dim pPoint As Object = Nothing
-            Dim pAxis As Object = Nothing
-            Dim pPlane As Object = Nothing
+            Dim pX As Object = Nothing
+            Dim pY As Object = Nothing
+            Dim pZ As Object = Nothing
             Dim pXYRatio As Object = Nothing
             Dim pLine As Object = Nothing
             Dim pEntityInfo As Object = Nothing
@@ -90,7 +90,7 @@ Imports System.Runtime.InteropServices
 
                 ' Late-bound call, so it needs Option Strict Off. It fills the ByRef arguments.
                 ' Exiting here skips the cleanup after End Try.
-                If Not view.Get3DPointByMouse(xObj, yObj, pPoint, pAxis, pPlane, pXYRatio, pLine, pEntityInfo, pProxyPoint, pEntityInfos) Then
+                If Not view.Get3DPointByMouse(xObj, yObj, pX, pY, pZ, pXYRatio, pLine, pEntityInfo, pProxyPoint, pEntityInfos) Then
 
 
                     Exit Sub
@@ -98,7 +98,7 @@ Imports System.Runtime.InteropServices
                 End If
                 ' Invoke runs Setter on the thread that owns main's controls and blocks until it
                 ' returns. The array elements become Setter's x, y and z in that order.
-                main.Invoke(New Tailer(AddressOf Setter), New Object() {pPoint, pAxis, pPlane})
+                main.Invoke(New Tailer(AddressOf Setter), New Object() {pX, pY, pZ})
             Catch ex As Exception
 
 
