@@ -66,8 +66,8 @@ Imports System.Runtime.InteropServices
         Public Sub OnMouseLButtonDown(ByVal sysObj As Object, ByVal viewObj As Object, ByVal xObj As Object, ByVal yObj As Object)
             Dim application As Object
             application = sysObj
-            Dim sd As Object
-            sd = application.ViewManager
+            Dim vm As Object
+            vm = application.ViewManager
 
 
 
@@ -105,7 +105,7 @@ Imports System.Runtime.InteropServices
             End Try
             ' References are dropped before collecting so these objects can be reclaimed.
             application = Nothing
-            sd = Nothing
+            vm = Nothing
             GC.Collect()
         End Sub
 
