@@ -1,7 +1,6 @@
 Imports System.Diagnostics.Process
 
 Public Class Main
-    'Stoneyインスタンス取得用
     Public toppoint As p3d
     ''' <summary>
     ''' Kept as a late-bound field so the view manager can be dropped when the form closes.
@@ -30,6 +29,7 @@ Public Class Main
 
     Private Sub ButtonPick_Click(sender As System.Object, e As System.EventArgs) Handles ButtonPick.Click
         Dim myhc As MyHandler
+        'Stoneyインスタンス取得用
         Dim StoneyDesigner As Object
         Try
             ButtonPick.Enabled = False
