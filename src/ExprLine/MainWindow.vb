@@ -46,7 +46,7 @@ Public Class MainWindow
 
     Private Sub ButtonExec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonExec.Click
         Dim objActor As Actor, isClose As Boolean, modConst As Double, isNoEnd As Boolean
-        Dim voxarr() As p3d, nn As Integer
+        Dim points() As p3d, sectionCount As Integer
         Dim bFlag3DCSR As Boolean
         ' The control's maximum of 99999999 fits in an Integer.
         RandSeed = NumericUpDownRS.Value
@@ -81,7 +81,7 @@ Public Class MainWindow
         Double.TryParse(TextBoxStart.Text, sttVal)
         Double.TryParse(TextBoxEnd.Text, endVal)
 
-        nn = NumericUpDownCount.Value '分割数
+        sectionCount = NumericUpDownCount.Value '分割数
         isClose = CheckBoxClose.Checked
         isNoEnd = CheckBoxDec.Checked
 
@@ -89,7 +89,7 @@ Public Class MainWindow
 
         ' The omit-end option needs at least 2 segments. The NumericUpDown minimum of 1 does not
         ' prevent this case.
-        If isNoEnd = True And nn < 2 Then
+        If isNoEnd = True And sectionCount < 2 Then
             MessageBox.Show("分割数を2以上にしてください。")
             Exit Sub
         End If
@@ -101,10 +101,10 @@ Public Class MainWindow
         ' whereas the variables fall back to 0.
         Expr.ModConst = modConst
         Try
-            voxarr = Expr.MakeLine(expx, expy, expz, sttVal, endVal, nn, isNoEnd, RandSeed)
+            points = Expr.MakeLine(expx, expy, expz, sttVal, endVal, sectionCount, isNoEnd, RandSeed)
             ' The mode is passed as the combo box index, so the item order in the designer must
             ' match what ModLine expects.
-            Call Expr.ModLine(voxarr, ComboBoxCoMode.SelectedIndex)
+            Call Expr.ModLine(points, ComboBoxCoMode.SelectedIndex)
 
         Catch ex As Exception
             MessageBox.Show("座標生成：" & ex.Message)
@@ -113,7 +113,7 @@ Public Class MainWindow
 
         Try
             objActor = New Actor
-            objActor.Execute(voxarr, isClose, bFlag3DCSR)
+            objActor.Execute(points, isClose, bFlag3DCSR)
 
         Catch ex As Exception
             MessageBox.Show("ポリライン生成：" & ex.Message)
