@@ -8,7 +8,7 @@ Public Class MainWindow
     ''' Slots are fixed by the varEntry calls in MainWindow_Load: t is 0, i is 1, and a through f
     ''' are 2 to 7. Only slots 2 to 7 are filled from the form.
     ''' </summary>
-    Dim Vars(7) As Double '変数の名前テーブル i,a,b,c,d,e,f,t ABCDEF なし
+    Dim Vars(7) As Double '変数の名前テーブル t,i,a,b,c,d,e,f ABCDEF なし
     Dim RandSeed As Integer
     Dim Comment As String = ""
 
