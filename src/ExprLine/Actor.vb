@@ -17,8 +17,7 @@ Public Class Actor
             sys = GetObject(, "StoneyDesigner.System")
             vm = sys.ViewManager
             model = sys.Model
-            Dim mdl = model
-            mdl.BeginUndoCommand("式ライン")
+            model.BeginUndoCommand("式ライン")
             obj = makeLine(points, closeFlag)
             If use3DCursor Then
                 crs = vm.ThreeDCursor
@@ -27,7 +26,7 @@ Public Class Actor
                     obj.Transfer(tr)
                 End If
             End If
-            mdl.EndUndoCommand()
+            model.EndUndoCommand()
             vm.Redraw()
         Finally
             ' Drops every reference to the application's objects and forces a collection, so their
