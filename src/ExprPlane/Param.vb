@@ -111,7 +111,7 @@ Public Class Param
             ' right after "=" stay in the value.
             line = line.Trim
 
-            ' 空白行およびコメント行は無视する
+            ' 空白行およびコメント行は無視する
             If (line <> "") And (line.StartsWith("#") = False) Then
                 pos = line.IndexOf("=")
                 ' pos > 0 skips lines with no "=" and lines whose key would be empty.
