@@ -122,21 +122,21 @@ Public Class UtilWin
                 '選択要素のみを対象にする
                 If fig.Select() AndAlso fig.Type() = 4 Then
 
-                    Dim s() As Object = Nothing
-                    Dim ns() As Object = Nothing
-                    Dim d() As Object = Nothing
+                    Dim vertices() As Object = Nothing
+                    Dim ends() As Object = Nothing
+                    Dim closed() As Object = Nothing
 
                     'ループデータの取得
-                    fig.GetLoopData(s, ns, d)
+                    fig.GetLoopData(vertices, ends, closed)
 
-                    Dim cnt As Object = ns(0) 'ns(0)がループ数
-                    ' The bound is inclusive, so ns(0)+1 positions are read from s; for example,
-                    ' ns(0)=3 reads s(0) through s(3).
+                    Dim cnt As Object = ends(0) 'ends(0)がループ数
+                    ' The bound is inclusive, so ends(0)+1 positions are read from vertices; for
+                    ' example, ends(0)=3 reads vertices(0) through vertices(3).
                     For n As Integer = 0 To cnt
                         Dim x As Object = Nothing
                         Dim y As Object = Nothing
                         Dim z As Object = Nothing
-                        s(n).GetPosition(x, y, z)
+                        vertices(n).GetPosition(x, y, z)
 
                         ps.Add(New p3d(x, y, z))
                     Next
