@@ -129,10 +129,10 @@ Public Class UtilWin
                     'ループデータの取得
                     fig.GetLoopData(vertices, ends, closed)
 
-                    Dim cnt As Object = ends(0) 'ends(0)がループ数
+                    Dim lastIdx As Object = ends(0) 'ends(0)は最初のループの最後の頂点番号
                     ' The bound is inclusive, so ends(0)+1 positions are read from vertices; for
                     ' example, ends(0)=3 reads vertices(0) through vertices(3).
-                    For n As Integer = 0 To cnt
+                    For n As Integer = 0 To lastIdx
                         Dim x As Object = Nothing
                         Dim y As Object = Nothing
                         Dim z As Object = Nothing
