@@ -265,16 +265,16 @@ Public Class Actor
     ''' Each face is its own four-element Integer array, placed in one Object array.
     ''' </summary>
     Private Function makeSDiv() As Object
-        Dim fcot(quads.Length - 1) As Object
+        Dim faces(quads.Length - 1) As Object
         Dim idx As Integer = 0
         Dim fc As Integer()
         For Each q As quad In quads
             fc = New Integer() {q.p0, q.p1, q.p2, q.p3}
-            fcot(idx) = fc
+            faces(idx) = fc
             idx += 1
         Next
         Dim ret = model.CreateSDivSurface
-        ret.Init(vx, vy, vz, fcot)
+        ret.Init(vx, vy, vz, faces)
         Me.model.Add(ret)
         Return ret
     End Function
