@@ -235,10 +235,10 @@ Public Class MainWindow
         act.CoMode = ComboBoxCoMode.SelectedIndex
         act.Use3DCursor = CheckBoxU3D.Checked
         '定数
-        Dim tmp As Double
+        Dim modConst As Double
         ' The coordinate constant falls back to 1.0 instead of 0 when the text does not parse.
-        If (Double.TryParse(TextBoxModConst.Text, tmp) = False) Then tmp = 1.0
-        ExprLn.Expr.ModConst = tmp
+        If (Double.TryParse(TextBoxModConst.Text, modConst) = False) Then modConst = 1.0
+        ExprLn.Expr.ModConst = modConst
         ' ModConst has already been written above, so it stays changed even when this check stops
         ' the run.
         If (act.V_NoEndFlag And (act.V_SectionCount < 2)) Then
