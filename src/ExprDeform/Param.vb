@@ -161,7 +161,6 @@ Public Class Param
     ''' digits beyond the Int32 range all give 0.
     ''' </summary>
     Private Function str2int(ByVal str As String) As Integer
-        Dim j As Integer
         Dim c As Char
         Dim sb As System.Text.StringBuilder
 
@@ -173,8 +172,7 @@ Public Class Param
                 If Char.IsDigit(c) = False Then Exit For
                 sb.Append(c)
             Next
-            j = System.Convert.ToInt32(sb.ToString)
-            Return j
+            Return System.Convert.ToInt32(sb.ToString)
         Catch ex As Exception
         End Try
         Return 0
