@@ -126,7 +126,7 @@ Public Class Param
                         Case "COMODE"
                             ModeIdx = str2int(ValStr)
                             ' Clamps the mode index to 0 to 27 before the cast to Expr.CoMode.
-                            If ModeIdx < 0 Then ModeIdx = 0 Else If ModeIdx >= 28 Then ModeIdx = 27
+                            If ModeIdx < 0 Then ModeIdx = 0 Else If ModeIdx >= Expr.CoMode.MAXCOUNT Then ModeIdx = 27
                             CoMode = CType(ModeIdx, Expr.CoMode)
                         Case "MODCONST"
                             ModConst = ValStr
