@@ -72,10 +72,9 @@ Public Class Actor
             If sys Is Nothing Then Return
             vm = sys.ViewManager
             model = sys.Model
-            Dim mdl = model
             ' Everything added in the T loop falls between Begin and EndUndoCommand, so all copies
             ' undo as one step.
-            mdl.BeginUndoCommand("式プレーン")
+            model.BeginUndoCommand("式プレーン")
 
             'T_SectionCount
             Dim tc As Integer = Me.T_SectionCount
@@ -119,7 +118,7 @@ Public Class Actor
                     End If
                 End If
             Next
-            mdl.EndUndoCommand()
+            model.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
             If model IsNot Nothing Then model.EndUndoCommand()
@@ -296,8 +295,7 @@ Public Class Actor
             If sys Is Nothing Then Return
             vm = sys.ViewManager
             model = sys.Model
-            Dim mdl = model
-            mdl.BeginUndoCommand("式プレーン")
+            model.BeginUndoCommand("式プレーン")
 
             'T_SectionCount
             Dim tc As Integer = Me.T_SectionCount
@@ -344,7 +342,7 @@ Public Class Actor
                     End If
                 End If
             Next
-            mdl.EndUndoCommand()
+            model.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
             If model IsNot Nothing Then model.EndUndoCommand()
@@ -418,8 +416,7 @@ Public Class Actor
             If sys Is Nothing Then Return
             vm = sys.ViewManager
             model = sys.Model
-            Dim mdl = model
-            mdl.BeginUndoCommand("式プレーン")
+            model.BeginUndoCommand("式プレーン")
 
             'T_SectionCount
             Dim tc As Integer = Me.T_SectionCount
@@ -458,7 +455,7 @@ Public Class Actor
                     End If
                 End If
             Next
-            mdl.EndUndoCommand()
+            model.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
             If model IsNot Nothing Then model.EndUndoCommand()
@@ -490,8 +487,7 @@ Public Class Actor
             If sys Is Nothing Then Return
             vm = sys.ViewManager
             model = sys.Model
-            Dim mdl = model
-            mdl.BeginUndoCommand("式プレーン")
+            model.BeginUndoCommand("式プレーン")
 
             'T_SectionCount
             Dim tc As Integer = Me.T_SectionCount
@@ -533,7 +529,7 @@ Public Class Actor
                     End If
                 End If
             Next
-            mdl.EndUndoCommand()
+            model.EndUndoCommand()
             vm.Redraw()
         Catch ex As Exception
             If model IsNot Nothing Then model.EndUndoCommand()
