@@ -177,4 +177,13 @@ public class ExprTests
         Assert.Equal("オーバーフロー", ex.Message);
         Assert.Equal(1.0, Eval("ER(1/0)+1"));
     }
+
+    [Fact]
+    public void ErsReplacesEachNonFiniteKindByItsOwnArgument()
+    {
+        Assert.Equal(1.0, Eval("ERS(-1/0,1,2,3)"));
+        Assert.Equal(2.0, Eval("ERS(0/0,1,2,3)"));
+        Assert.Equal(3.0, Eval("ERS(1/0,1,2,3)"));
+        Assert.Equal(5.0, Eval("ERS(5,1,2,3)"));
+    }
 }
