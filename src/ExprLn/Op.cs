@@ -513,17 +513,17 @@ namespace ExprLn
       double np, nm, na, n;
 
       np = stack.Pop();
-      nm = stack.Pop();
       na = stack.Pop();
+      nm = stack.Pop();
       n = stack.Pop();
 
       if (Double.IsNegativeInfinity(n))
       {
-        n = na;
+        n = nm;
       }
       else if (Double.IsNaN(n))
       {
-        n = nm;
+        n = na;
       }
       else if (Double.IsPositiveInfinity(n))
       {
