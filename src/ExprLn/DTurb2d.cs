@@ -7,29 +7,29 @@ namespace ExprLn {
 		/// division, so it returns the zero vector from new p2d().
 		/// </summary>
 		public static p2d com(p2d src, int octave, Func<p2d, p2d> func) {
-			p2d n;
+			p2d res;
 			// This is a working copy of src, rewritten on each octave, so src itself is never
 			// modified.
-			var n2 = new p2d(src);
-			n = new p2d();
-			var n3 = 1.0;
-			var n4 = 0.0;
+			var pp = new p2d(src);
+			res = new p2d();
+			var amp = 1.0;
+			var nrm = 0.0;
 			if(octave > 0) {
-				for(var n5 = 0; n5 < octave; ++n5) {
-					n2.x = src.x * n3 + 123.456;
-					n2.y = src.y * n3 + 654.321;
-					n4 += 1.0 / n3;
-					var n6 = func(n2);
-					n.x += n6.x / n3;
-					n.y += n6.y / n3;
-					n3 *= 2.0;
+				for(var i = 0; i < octave; ++i) {
+					pp.x = src.x * amp + 123.456;
+					pp.y = src.y * amp + 654.321;
+					nrm += 1.0 / amp;
+					var d = func(pp);
+					res.x += d.x / amp;
+					res.y += d.y / amp;
+					amp *= 2.0;
 				}
 				// Dividing by the weights, for example 1 + 0.5 = 1.5, turns the sum into a
 				// weighted mean.
-				n.x /= n4;
-				n.y /= n4;
+				res.x /= nrm;
+				res.y /= nrm;
 			}
-			return n;
+			return res;
 		}
 		public static p2d dturb(p2d src, int octave) {
 			return com(src, octave, DNoise2d.dnoise);

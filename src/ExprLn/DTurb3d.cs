@@ -7,34 +7,34 @@ namespace ExprLn {
 		/// octave 0 or less, it returns a zero vector.
 		/// </summary>
 		public static p3d com(p3d src, int octave, Func<p3d, p3d> func) {
-			p3d n;
-			p3d n2;
+			p3d res;
+			p3d d;
 			// This is copied from src so the loop can overwrite its fields without changing the
 			// caller's point.
-			var n3 = new p3d(src);
-			n = new p3d();
-			n.x = (n.y = (n.z = 0.0));
-			var n4 = 1.0;
-			var n5 = 0.0;
+			var pp = new p3d(src);
+			res = new p3d();
+			res.x = (res.y = (res.z = 0.0));
+			var amp = 1.0;
+			var nrm = 0.0;
 			if(octave > 0) {
-				for(var n6 = 0; n6 < octave; ++n6) {
-					n3.x = src.x * n4 + 123.456;
-					n3.y = src.y * n4 + 654.321;
-					n3.z = src.z * n4 + 972.143;
-					n5 += 1.0 / n4;
-					n2 = func(n3);
-					n.x += n2.x / n4;
-					n.y += n2.y / n4;
-					n.z += n2.z / n4;
-					n4 *= 2.0;
+				for(var i = 0; i < octave; ++i) {
+					pp.x = src.x * amp + 123.456;
+					pp.y = src.y * amp + 654.321;
+					pp.z = src.z * amp + 972.143;
+					nrm += 1.0 / amp;
+					d = func(pp);
+					res.x += d.x / amp;
+					res.y += d.y / amp;
+					res.z += d.z / amp;
+					amp *= 2.0;
 				}
 				// Dividing by the weight total keeps the result a weighted mean. For 2 octaves the
 				// total is 1.5.
-				n.x /= n5;
-				n.y /= n5;
-				n.z /= n5;
+				res.x /= nrm;
+				res.y /= nrm;
+				res.z /= nrm;
 			}
-			return n;
+			return res;
 		}
 		public static p3d dturb(p3d src, int octave) {
 			return com(src, octave, DNoise3d.dnoise);

@@ -8,18 +8,18 @@ namespace ExprLn {
 		public static double com(double src, int octave, Func<double, double> func) {
 			int n;
 			double result;
-			var n2 = 1.0;
+			var amp = 1.0;
 			result = 0.0;
-			var n3 = 0.0;
+			var nrm = 0.0;
 			for(n = 0; n < octave; ++n) {
 				// The fixed offset is added after scaling, so each octave samples a shifted point
 				// instead of the origin.
-				result += func(src * n2 + 123.456) / n2;
-				n3 += 1.0 / n2;
-				n2 *= 2.0;
+				result += func(src * amp + 123.456) / amp;
+				nrm += 1.0 / amp;
+				amp *= 2.0;
 			}
 			// With octave 0 or less, this divides 0 by 0 and returns NaN.
-			return result / n3;
+			return result / nrm;
 		}
 		public static double turb(double src, int octave) {
 			return com(src, octave, Noise1d.noise);

@@ -8,21 +8,21 @@ namespace ExprLn {
 	internal class Turb2d {
 		public static double com(p2d src, int octave, Func<p2d, double> func) {
 			int n;
-			var n2 = new p2d();
+			var pp = new p2d();
 			double result;
-			var n3 = 1.0;
+			var amp = 1.0;
 			result = 0.0;
-			var n4 = 0.0;
+			var nrm = 0.0;
 			for(n = 0; n < octave; ++n) {
-				n2.x = src.x * n3 + 123.456;
-				n2.y = src.y * n3 + 654.321;
+				pp.x = src.x * amp + 123.456;
+				pp.y = src.y * amp + 654.321;
 				// The weight total for 3 octaves is 1 + 0.5 + 0.25 = 1.75. With octave 0 or less
 				// this stays 0, and the return is 0/0, which is NaN.
-				n4 += 1.0 / n3;
-				result += func(n2) / n3;
-				n3 *= 2.0;
+				nrm += 1.0 / amp;
+				result += func(pp) / amp;
+				amp *= 2.0;
 			}
-			return result / n4;
+			return result / nrm;
 		}
 		public static double turb(p2d src, int octave) {
 			return com(src, octave, Noise2d.noise);
