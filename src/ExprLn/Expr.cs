@@ -152,10 +152,10 @@ namespace ExprLn
         /// <param name="index">内部配列番号</param>
         /// <param name="val">保存する値</param>
         /// <returns>保存した値</returns>
-        /// <remarks>exprからはtemp(index, val)の形で呼び出されます。</remarks>
+        /// <remarks>exprからはWR(index, val)の形で呼び出されます。</remarks>
         public static double TempSet(double index, double val)
         {
-            // Returns the stored value so that temp(i, v) can sit inside a larger formula and pass
+            // Returns the stored value so that WR(i, v) can sit inside a larger formula and pass
             // v along.
             TempVar[TempIndex(index)] = val;
             return val;
@@ -165,7 +165,7 @@ namespace ExprLn
         /// </summary>
         /// <param name="index">内部配列番号</param>
         /// <returns>読み出した値</returns>
-        /// <remarks>exprからはget(index)の形で呼び出されます。</remarks>
+        /// <remarks>exprからはRD(index)の形で呼び出されます。</remarks>
         public static double TempGet(double index)
         {
             return TempVar[TempIndex(index)];

@@ -95,7 +95,7 @@ namespace ExprLn
 		}
 	}
 
-	// PWM波(duty比,x)
+	// PWM波(x,duty比)
 	internal class OprFuncWavePWM : Op
 	{
 		static OprFuncWavePWM()

@@ -102,7 +102,7 @@ namespace ExprLn
         #region 構文解析
         /// <summary>
         /// The comma has the lowest precedence: each earlier value is dropped, so "a, b" yields b,
-        /// while a's side effects (such as temp) still happen.
+        /// while a's side effects (such as WR) still happen.
         /// </summary>
         private void expr()
         {

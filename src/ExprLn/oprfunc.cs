@@ -145,9 +145,9 @@ namespace ExprLn
         }
         public override int paramcount { get { return 1; } }
         /// <summary>
-        /// Reads back what WR stored under the given key. The key is passed as a double, so it must
-        /// match the stored key exactly; a key computed as 0.1+0.2 will not find one written as
-        /// 0.3.
+        /// Reads back what WR stored under the given key. The key goes through the same slot mapping
+        /// as in WR (Expr.TempIndex truncates it), so a key computed as 0.1+0.2 finds one written
+        /// as 0.3.
         /// </summary>
         public override bool Eval(Stack<double> stack)
         {
