@@ -301,18 +301,18 @@ namespace ExprLn
 			var i = (_paramcount > 1) ? Expr.PointsArrayIndex((int)stack.Pop()) : 0;
 			var p = Expr.PointsArray[i];
 			var count = p.Length;
-			var t2 = count - 1;
+			var segs = count - 1;
 			// t below 0, or a polyline with only one point, clamps to the first point.
-			if (t < 0 || t2 < 1) {
+			if (t < 0 || segs < 1) {
 				stack.Push(p[0].x);
 			} else if (t < 1) {
 				// t in [0, 1) spans the whole polyline, with each segment taking an equal share.
 				// With 5 points, t = 0.6 scales to 2.4, giving segment 2 and a fraction of 0.4
-				// toward point 3. Because t < 1, ita + 1 is always a valid index.
-				t *= t2;
-				int ita = (int)Math.Floor(t);
-				double tt = t - ita;
-				double[] data = { p[ita].x, p[ita + 1].x };
+				// toward point 3. Because t < 1, seg + 1 is always a valid index.
+				t *= segs;
+				int seg = (int)Math.Floor(t);
+				double tt = t - seg;
+				double[] data = { p[seg].x, p[seg + 1].x };
 				stack.Push(Plot.Linear1d(data, tt));
 			} else {
 				// t of 1 or more clamps to the last point.
@@ -356,14 +356,14 @@ namespace ExprLn
 			var i = (_paramcount > 1) ? Expr.PointsArrayIndex((int)stack.Pop()) : 0;
 			var p = Expr.PointsArray[i];
 			var count = p.Length;
-			var t2 = count - 1;
-			if (t < 0 || t2 < 1) {
+			var segs = count - 1;
+			if (t < 0 || segs < 1) {
 				stack.Push(p[0].y);
 			} else if (t < 1) {
-				t *= t2;
-				int ita = (int)Math.Floor(t);
-				double tt = t - ita;
-				double[] data = { p[ita].y, p[ita + 1].y };
+				t *= segs;
+				int seg = (int)Math.Floor(t);
+				double tt = t - seg;
+				double[] data = { p[seg].y, p[seg + 1].y };
 				stack.Push(Plot.Linear1d(data, tt));
 			} else {
 				stack.Push(p[count - 1].y);
@@ -406,14 +406,14 @@ namespace ExprLn
 			var i = (_paramcount > 1) ? Expr.PointsArrayIndex((int)stack.Pop()) : 0;
 			var p = Expr.PointsArray[i];
 			var count = p.Length;
-			var t2 = count - 1;
-			if (t < 0 || t2 < 1) {
+			var segs = count - 1;
+			if (t < 0 || segs < 1) {
 				stack.Push(p[0].z);
 			} else if (t < 1) {
-				t *= t2;
-				int ita = (int)Math.Floor(t);
-				double tt = t - ita;
-				double[] data = { p[ita].z, p[ita + 1].z };
+				t *= segs;
+				int seg = (int)Math.Floor(t);
+				double tt = t - seg;
+				double[] data = { p[seg].z, p[seg + 1].z };
 				stack.Push(Plot.Linear1d(data, tt));
 			} else {
 				stack.Push(p[count - 1].z);
