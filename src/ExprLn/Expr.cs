@@ -187,12 +187,12 @@ namespace ExprLn
             double SttVal, double Endval, int SectionCount,
             bool NoEndFlag, int randseed)
         {
-            double Step;
+            double Span;
             int Count;
             // Holds the whole span, not the per-step size; each sample is computed as SttVal +
             // span * idx / SectionCount. With 0..1 and 4 sections this gives 0, 0.25, 0.5, 0.75,
             // 1.
-            Step = (Endval - SttVal);
+            Span = (Endval - SttVal);
             // Without NoEndFlag one extra sample is made so that both ends are included. A
             // SectionCount of 0 then gives a single point equal to Endval.
             Count = NoEndFlag ? SectionCount : SectionCount + 1;
@@ -206,7 +206,7 @@ namespace ExprLn
                 // The last index is assigned Endval exactly, so rounding in the division cannot
                 // leave the end point slightly off. Formulas see u in Vars[0] and the sample index
                 // in Vars[1].
-                Vars[0] = (idx == SectionCount) ? Endval : SttVal + Step * idx / SectionCount;
+                Vars[0] = (idx == SectionCount) ? Endval : SttVal + Span * idx / SectionCount;
                 Vars[1] = idx;
                 // The three formulas run in x, y, z order against the same variables; random draws
                 // and temp slots are consumed in that order.
@@ -236,12 +236,12 @@ namespace ExprLn
             double V_SttVal, double V_EndVal, int V_SectionCount, bool V_NoEndFlag,
             int randseed)
         {
-            double UStep, VStep;
+            double USpan, VSpan;
             int U_Count, V_Count;
             double[] u_buff;
             // Same span-and-divide scheme as MakeLine, applied independently in u and v.
-            UStep = (U_EndVal - U_SttVal);
-            VStep = (V_EndVal - V_SttVal);
+            USpan = (U_EndVal - U_SttVal);
+            VSpan = (V_EndVal - V_SttVal);
             U_Count = U_NoEndFlag ? U_SectionCount : U_SectionCount + 1;
             V_Count = V_NoEndFlag ? V_SectionCount : V_SectionCount + 1;
             // Rows are v and columns are u, so the array is indexed [v, u].
@@ -252,14 +252,14 @@ namespace ExprLn
             for (int uidx = 0; uidx < U_Count; uidx++)
             {
                 // The u values are computed once and reused for every row of v.
-                u_buff[uidx] = (uidx == U_SectionCount) ? U_EndVal : U_SttVal + UStep * uidx / U_SectionCount;
+                u_buff[uidx] = (uidx == U_SectionCount) ? U_EndVal : U_SttVal + USpan * uidx / U_SectionCount;
             }
             
             for (int vidx = 0; vidx < V_Count; vidx++)
             {
                 // In the surface, v goes in Vars[1] and the indices go in Vars[3] (u) and Vars[4]
                 // (v); this differs from MakeLine, where Vars[1] holds the index.
-                Vars[1] = (vidx == V_SectionCount) ? V_EndVal : V_SttVal + VStep * vidx / V_SectionCount;
+                Vars[1] = (vidx == V_SectionCount) ? V_EndVal : V_SttVal + VSpan * vidx / V_SectionCount;
                 Vars[4] = vidx;
                 for (int uidx = 0; uidx < U_Count; uidx++)
                 {
