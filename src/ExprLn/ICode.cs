@@ -281,7 +281,7 @@ namespace ExprLn
         }
         private bool func()
         {
-            string funcName = source[index].lavelval.ToUpper();
+            string funcName = source[index].labelval.ToUpper();
             Op opr;
             // A fresh Op instance is made for each use, so setting paramcount later affects only
             // this call.
@@ -354,7 +354,7 @@ namespace ExprLn
         }
         private bool var()
         {
-            string varName = source[index].lavelval.ToUpper();
+            string varName = source[index].labelval.ToUpper();
             if (varTable.ContainsKey(varName))
             {
                 int num = varTable[varName];

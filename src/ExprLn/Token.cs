@@ -266,7 +266,7 @@ internal class TokenCode {
 		public TOKEN code;
 		public long intval;
 		public double fltval;
-		public string lavelval="";
+		public string labelval="";
 
 		public TokenCode(TOKEN code) {
 			this.code=code;
@@ -284,7 +284,7 @@ internal class TokenCode {
 
 		public TokenCode(string val) {
 			code = TOKEN.LABEL;
-			lavelval=val.ToUpper();
+			labelval=val.ToUpper();
 		}
 	}
 }
